@@ -3,14 +3,14 @@
 ' there is, the Mainframe34980A stand-in beside it. Only the members the program calls are here.
 Public Module visa32
 
-    Public Const VI_SUCCESS As Integer = 0
+    Private Const VI_SUCCESS As Integer = 0
     Public Const VI_ATTR_TMO_VALUE As Integer = &H3FFF001A
-    Public Const VI_ERROR_INV_OBJECT As Integer = &HBFFF000E
-    Public Const VI_ERROR_RSRC_NFOUND As Integer = &HBFFF0011
-    Public Const VI_ERROR_INV_RSRC_NAME As Integer = &HBFFF0012
-    Public Const VI_ERROR_TMO As Integer = &HBFFF0015
-    Public Const VI_ERROR_NSUP_ATTR As Integer = &HBFFF001D
-    Public Const VI_ERROR_INV_FMT As Integer = &HBFFF003F
+    Private Const VI_ERROR_INV_OBJECT As Integer = &HBFFF000E
+    Private Const VI_ERROR_RSRC_NFOUND As Integer = &HBFFF0011
+    Private Const VI_ERROR_INV_RSRC_NAME As Integer = &HBFFF0012
+    Private Const VI_ERROR_TMO As Integer = &HBFFF0015
+    Private Const VI_ERROR_NSUP_ATTR As Integer = &HBFFF001D
+    Private Const VI_ERROR_INV_FMT As Integer = &HBFFF003F
 
     ''' <summary>
     ''' A resource manager session has no Instrument; an instrument session names the resource
