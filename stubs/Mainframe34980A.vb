@@ -55,9 +55,9 @@ Public Class Mainframe34980A
 
     Private Sub Execute(ByVal command As String)
         Console.WriteLine("-> " & command)
-        Dim header As String = UCase(command.Split(" "c)(0))
-        Dim argument As String = command.Substring(command.Split(" "c)(0).Length).Trim()
-        Select Case header
+        Dim words() As String = command.Split(New Char() {" "c}, 2)
+        Dim argument As String = If(words.Length > 1, words(1).Trim(), "")
+        Select Case UCase(words(0))
             Case "*IDN?"
                 Reply("STAND-IN," & If(Environment.GetEnvironmentVariable(ModelSetting), "34980A") & "," & SerialNumber & ",1.0")
             Case "SYSTEM:CTYPE?"

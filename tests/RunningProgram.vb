@@ -36,8 +36,8 @@ Public Class RunningProgram
         End Using
     End Function
 
-    ''' <summary>The program's visible window of that name, once it shows.</summary>
-    Public Function WaitForWindow(ByVal name As String) As String
+    ''' <summary>A visible window of that name, once one shows; the test's own windows are gone by then.</summary>
+    Public Shared Function WaitForWindow(ByVal name As String) As String
         Return Xdotool("search --sync --onlyvisible --name """ & name & """")
     End Function
 
