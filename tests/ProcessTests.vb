@@ -16,7 +16,7 @@ Public Class ProcessTests
             program.Click(RunningProgram.TraceDataField)
             RunningProgram.Xdotool("key ctrl+a type 1,a,0")
             program.Click(RunningProgram.ExecuteButton)
-            Assert.NotEqual("", program.WaitForWindow("^34950A Example Program$"))
+            Assert.NotEqual("", RunningProgram.WaitForWindow("^34950A Example Program$"))
             RunningProgram.Xdotool("key Return")
             Assert.True(program.Ended())
             Dim log() As String = program.InstrumentLog
