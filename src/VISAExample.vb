@@ -307,6 +307,8 @@ Public Class VISAExample
                 errorStatus = visa32.viClose(vi)
             End If
 
+            ' Closing the previous resource manager also closes a session left open from it.
+            errorStatus = visa32.viClose(videfaultRM)
             errorStatus = visa32.viOpenDefaultRM(videfaultRM)
 
             ' The following is for a GPIB interface
@@ -441,6 +443,7 @@ Public Class VISAExample
         Dim error_number As Integer
         Dim error_message As String
         Dim errors_found As Integer
+        Dim error_text As String
         Try
 
             SendCmd("SYSTem:ERRor?")
@@ -452,9 +455,9 @@ Public Class VISAExample
             errors_found = 0
             Do Until error_number = 0
                 errors_found = 1
-                msg = "Error in: " & msg & vbLf
-                msg = msg & "Error Number: " & Str(error_number) & vbLf & "Error Message: " & error_message
-                MsgBox(msg, _
+                error_text = "Error in: " & msg & vbLf
+                error_text = error_text & "Error Number: " & Str(error_number) & vbLf & "Error Message: " & error_message
+                MsgBox(error_text, _
                        MsgBoxStyle.Information, "34950A Example Program")
                 SendCmd("SYSTem:ERRor?")
                 error_message = GetData()
@@ -482,6 +485,8 @@ Public Class VISAExample
     ''' </summary>
     Public Sub End_Prog()
         If connected = True Then
+            ' Cleared first, so that a write failing here ends the program instead of coming back.
+            connected = False
             SendCmd("*CLS")
             errorStatus = visa32.viClose(vi)
             errorStatus = visa32.viClose(videfaultRM)

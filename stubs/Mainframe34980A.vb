@@ -1,17 +1,21 @@
 ' Stand-in for the instrument: a 34980A mainframe with a 34950A digital I/O module in slot 1 and
 ' its other slots empty. It is no real device and no simulation of one; visa32 (stubs/visa32.vb)
 ' reaches it in this process. It answers the queries the program sends, queues a data type error
-' for a trace value that is no whole number, accepts every other command, and writes each command
-' it gets ("-> ") and each reply it gives ("<- ") to standard output, a line each.
+' for a trace value that is no whole number, accepts every other command until its cable is
+' pulled (STANDIN_UNPLUG_AT), and writes each command it gets ("-> ") and each reply it gives ("<- ")
+' to standard output, a line each.
 Public Class Mainframe34980A
 
     Public Shared ReadOnly Device As New Mainframe34980A
     Public Const SerialNumber As String = "SN00000001"
     ''' <summary>Names the model that *IDN? gives in place of 34980A.</summary>
     Public Const ModelSetting As String = "STANDIN_MODEL"
+    ''' <summary>Names the command at which the cable comes out: that write and every later one fail.</summary>
+    Public Const UnplugSetting As String = "STANDIN_UNPLUG_AT"
 
     Private ReadOnly errors As New Queue(Of String)
     Private output As String = ""
+    Private unplugged As Boolean = False
 
     ''' <summary>
     ''' It stands at GPIB0::9, at USB0::2391::1287::serial::0 and at TCPIP0::host::inst0 where the
@@ -32,13 +36,18 @@ Public Class Mainframe34980A
         Return False
     End Function
 
-    ''' <summary>Takes the text that the program writes: one command a line.</summary>
-    Public Sub Write(ByVal text As String)
+    ''' <summary>Takes the text that the program writes: one command a line. False once the cable is out.</summary>
+    Public Function Write(ByVal text As String) As Boolean
         For Each command As String In text.Split(ChrW(10))
             command = command.Trim()
-            If command <> "" Then Execute(command)
+            If command <> "" Then
+                unplugged = unplugged OrElse command = Environment.GetEnvironmentVariable(UnplugSetting)
+                If unplugged Then Return False
+                Execute(command)
+            End If
         Next
-    End Sub
+        Return True
+    End Function
 
     ''' <summary>The oldest reply up to and with its line feed, at most count characters, or Nothing.</summary>
     Public Function Read(ByVal count As Integer) As String

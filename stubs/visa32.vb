@@ -10,6 +10,7 @@ Public Module visa32
     Private Const VI_ERROR_INV_RSRC_NAME As Integer = &HBFFF0012
     Private Const VI_ERROR_TMO As Integer = &HBFFF0015
     Private Const VI_ERROR_NSUP_ATTR As Integer = &HBFFF001D
+    Private Const VI_ERROR_IO As Integer = &HBFFF003E
     Private Const VI_ERROR_INV_FMT As Integer = &HBFFF003F
 
     ''' <summary>
@@ -103,7 +104,7 @@ Public Module visa32
     Public Function viPrintf(ByVal vi As Integer, ByVal writeFmt As String) As Integer
         Dim instrument As Mainframe34980A = OpenInstrument(vi)
         If instrument Is Nothing Then Return VI_ERROR_INV_OBJECT
-        instrument.Write(writeFmt)
+        If Not instrument.Write(writeFmt) Then Return VI_ERROR_IO
         Return VI_SUCCESS
     End Function
 

@@ -30,4 +30,28 @@ Public Class ProcessTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub FailedWriteShowsAnIOErrorAndEndsTheProgram()
+        Environment.SetEnvironmentVariable(Mainframe34980A.UnplugSetting, "SYST:CPON 1")
+        Try
+            Using program As New RunningProgram
+                program.Click(RunningProgram.ExecuteButton)
+                ' One I/O Error for the failed command and one for the *CLS that End_Prog tries.
+                Dim shown As String = "none"
+                For Each failedWrite As String In {"SYST:CPON 1", "*CLS"}
+                    Dim box As String = shown
+                    Do While box = shown
+                        box = RunningProgram.WaitForWindow("^34950A Example Program$")
+                    Loop
+                    RunningProgram.Xdotool("key Return")
+                    shown = box
+                Next
+                Assert.True(program.Ended())
+                Assert.Equal("<- STAND-IN,34950A,0,1.0", program.InstrumentLog.Last())
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable(Mainframe34980A.UnplugSetting, Nothing)
+        End Try
+    End Sub
+
 End Class
